@@ -137,6 +137,10 @@ Public Class XmlWriterTests
     <Fact>
     Public Sub LoadMediaReadsTheLength()
         Dim media As New clsDirectXAudio()
+        media.MediaVolume = -500
+        Assert.Equal(-500, media.MediaVolume)
+        Assert.Equal(0.0, media.MediaPosition)
+
         media.LoadMedia(MakeMp3("length.mp3", 2600, Nothing))
         Assert.True(media.MediaLoaded)
         Assert.InRange(media.MediaDuration, 67.8, 68.0)

@@ -49,7 +49,7 @@ Public Class clsDirectXAudio
 
     Public Property MediaPosition() As Double
         Get
-            If cls_MediaType = "Audio" Then
+            If cls_MediaType = "Audio" AndAlso objAudio IsNot Nothing Then
                 cls_Position = objAudio.CurrentPosition
             End If
             Return cls_Position
@@ -67,14 +67,14 @@ Public Class clsDirectXAudio
 
     Public Property MediaVolume() As Integer
         Get
-            If cls_MediaType = "Audio" Then
+            If cls_MediaType = "Audio" AndAlso objAudio IsNot Nothing Then
                 cls_Volume = objAudio.Volume
             End If
             Return cls_Volume
         End Get
         Set(ByVal Value As Integer)
             cls_Volume = Value
-            If cls_MediaType = "Audio" Then
+            If cls_MediaType = "Audio" AndAlso objAudio IsNot Nothing Then
                 objAudio.Volume = Value
             End If
         End Set
