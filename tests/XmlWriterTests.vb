@@ -7,10 +7,10 @@ Imports XMLWriter
 
 Public Class XmlWriterTests
 
-    ' 417-byte MPEG-1 Layer III frames (128 kbit/s, 44.1 kHz) of silence: 1152 samples each.
+    ' 72-byte MPEG-2.5 Layer III frames (8 kbit/s, 8 kHz) of silence: 576 samples, 72 ms each.
     Private Shared Function MakeMp3(ByVal name As String, ByVal frames As Integer, ByVal tag As Byte()) As String
-        Dim frame(416) As Byte
-        frame(0) = &HFF : frame(1) = &HFB : frame(2) = &H90
+        Dim frame(71) As Byte
+        frame(0) = &HFF : frame(1) = &HE3 : frame(2) = &H18
         Dim path = IO.Path.Combine(IO.Path.GetTempPath(), name)
         Using fs = File.Create(path)
             For i = 1 To frames
@@ -94,10 +94,14 @@ Public Class XmlWriterTests
 
     <Fact>
     Public Sub SelectWritesTagsAndLengths()
-        Dim rock = MakeMp3("rock.mp3", 2600, Id3v1("Song A", "Artist A", 17))
+        Dim rock = MakeMp3("r&b.mp3", 50834, Id3v1("Song & A", "<Artist A>", 17))
         Dim plain = MakeMp3("plain.mp3", 200, Nothing)
         Dim xmlPath As String = Nothing
         Using form = AcceptedForm(xmlPath)
+            Answer(AddressOf form.buttonSelect.PerformClick, AddressOf CloseBox)
+            Assert.DoesNotContain("File created - songs.xml", form.lstActions.Items.Cast(Of String))
+            Assert.False(form.buttonValidate.Enabled)
+
             SelectMp3s(form, rock, plain)
             Assert.Equal("2 files selected", form.lblStatus.Text)
             Assert.True(form.buttonValidate.Enabled)
@@ -105,8 +109,8 @@ Public Class XmlWriterTests
 
         Dim infos = XDocument.Load(xmlPath & "songs.xml").Root.Elements("MP3Info").ToList()
         Assert.Equal(2, infos.Count)
-        Assert.Equal({"Song A", "Artist A", "1:7", "rock.mp3", "Rock"}, infos(0).Elements().Select(Function(e) e.Value))
-        Assert.Equal({"", "", "0:5", "plain.mp3", "None"}, infos(1).Elements().Select(Function(e) e.Value))
+        Assert.Equal({"Song & A", "<Artist A>", "61:0", "r&b.mp3", "Rock"}, infos(0).Elements().Select(Function(e) e.Value))
+        Assert.Equal({"", "", "0:14", "plain.mp3", "None"}, infos(1).Elements().Select(Function(e) e.Value))
     End Sub
 
     <Fact>
@@ -141,9 +145,9 @@ Public Class XmlWriterTests
         Assert.Equal(-500, media.MediaVolume)
         Assert.Equal(0.0, media.MediaPosition)
 
-        media.LoadMedia(MakeMp3("length.mp3", 2600, Nothing))
+        media.LoadMedia(MakeMp3("length.mp3", 1000, Nothing))
         Assert.True(media.MediaLoaded)
-        Assert.InRange(media.MediaDuration, 67.8, 68.0)
+        Assert.InRange(media.MediaDuration, 71.9, 72.1)
 
         Dim text = Path.Combine(Path.GetTempPath(), "text.mp3")
         File.WriteAllText(text, "not audio")

@@ -157,19 +157,19 @@ Public Class frmXMLWriter
                     MMedia.LoadMedia(strFilePath) 'loading the media to get the information about the item
                     media = New clsID3v1Reader(strFilePath) 'starting the reader to read the id3 info of the mp3 file
                     w.WriteLine("    <MP3Info>")
-                    w.WriteLine("        <TrackTitle>" & media.TrackTitle & "</TrackTitle>") ' the information read above is
-                    w.WriteLine("        <Artist>" & media.Artist & "</Artist>")             '   now written to the xml file.
+                    w.WriteLine("        <TrackTitle>" & System.Security.SecurityElement.Escape(media.TrackTitle) & "</TrackTitle>") ' the information read above is
+                    w.WriteLine("        <Artist>" & System.Security.SecurityElement.Escape(media.Artist) & "</Artist>")             '   now written to the xml file.
                     ' The duration is cut to whole seconds. For example, 245 seconds gives
                     ' strSeconds 5 and strMinutes 4, written as "4:5" with no zero padding.
                     media_Duration = Int(MMedia.MediaDuration)
                     strSeconds = media_Duration - Int(media_Duration / 60) * 60
-                    strMinutes = Int((media_Duration - Int(media_Duration / 3600) * 3600) / 60)
+                    strMinutes = Int(media_Duration / 60)
                     intSeconds = strMinutes.ToString & ":" & strSeconds.ToString
                     w.WriteLine("        <Length>" & intSeconds & "</Length>")
                     ' The media is unloaded before the next pass loads another file into the same
                     ' MMedia object.
                     MMedia.UnLoadMedia(strFilePath)
-                    w.WriteLine("        <Title>" & strFileShow & "</Title>")
+                    w.WriteLine("        <Title>" & System.Security.SecurityElement.Escape(strFileShow) & "</Title>")
 
                     ' The argument is only the fallback text: GetGenre returns it unchanged when
                     ' the genre code has no case below.
@@ -186,12 +186,12 @@ Public Class frmXMLWriter
                     w.Dispose()
                 End If
             End Try
-        End If
 
-        lstActions.Items.Add("File created - " & Trim(txtFileXML.Text))
-        lstActions.Items.Add("# of files selected.." & lstMP3.Items.Count.ToString)
-        lblStatus.Text = lstMP3.Items.Count.ToString & " files selected"
-        buttonValidate.Enabled = True
+            lstActions.Items.Add("File created - " & Trim(txtFileXML.Text))
+            lstActions.Items.Add("# of files selected.." & lstMP3.Items.Count.ToString)
+            lblStatus.Text = lstMP3.Items.Count.ToString & " files selected"
+            buttonValidate.Enabled = True
+        End If
 
     End Sub
 
