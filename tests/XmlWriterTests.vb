@@ -135,6 +135,11 @@ Public Class XmlWriterTests
             validate()
             Assert.Equal("File is InValid", form.lstActions.Items(form.lstActions.Items.Count - 1))
             Assert.Equal(1, boxes)
+
+            File.WriteAllText(xmlPath & "songs.xml", "<MP3StorageInfo>")
+            validate()
+            Assert.Equal("File is InValid", form.lstActions.Items(form.lstActions.Items.Count - 1))
+            Assert.Equal(2, boxes)
         End Using
     End Sub
 

@@ -298,11 +298,17 @@ Public Class frmXMLWriter
         ' mySchema.xsd must declare no targetNamespace.
         schemas.Add("", xmlPath & "mySchema.xsd") 'the empty string refers to the target namespace in the xsd file
         lstActions.Items.Add("Attempting to Validate")
-        Dim xml As XDocument = XDocument.Load(xmlPath & Trim(txtFileXML.Text)) ' uses the built-in LINQ function together with xsd
-        ' XSDErrors only ever sets the flag to True. Without this reset, a failure from an earlier
-        ' run would mark a corrected file invalid.
-        errors = False
-        xml.Validate(schemas, AddressOf XSDErrors) 'validates the documnet
+        Try
+            Dim xml As XDocument = XDocument.Load(xmlPath & Trim(txtFileXML.Text)) ' uses the built-in LINQ function together with xsd
+            ' XSDErrors only ever sets the flag to True. Without this reset, a failure from an earlier
+            ' run would mark a corrected file invalid.
+            errors = False
+            xml.Validate(schemas, AddressOf XSDErrors) 'validates the documnet
+        Catch ex As XmlException
+            ' A file that is not well-formed XML cannot be validated: its error is shown like a schema error.
+            MessageBox.Show(ex.Message)
+            errors = True
+        End Try
         If errors = True Then
             isValid = False
             lstActions.Items.Add("File is InValid")
