@@ -114,7 +114,6 @@ Public Class frmXMLWriter
 
     Private Sub loadFiles(ByVal mediaType As String) 'Main function for creating and xml file
         Dim mediaFiles As String
-        Dim ofd As OpenFileDialog
         Dim w As StreamWriter
         Dim media As clsID3v1Reader
         Dim media_Duration, strSeconds, strMinutes, intSeconds As String
@@ -126,7 +125,6 @@ Public Class frmXMLWriter
                 mediaFiles = audioFiles
         End Select
 
-        ofd = Me.ofd
         With ofd
             .InitialDirectory = strPath
             .Filter = mediaFiles
