@@ -116,7 +116,7 @@ Public Class frmXMLWriter
         Dim mediaFiles As String
         Dim w As StreamWriter
         Dim media As clsID3v1Reader
-        Dim media_Duration, strSeconds, strMinutes, intSeconds As String
+        Dim media_Duration, strSeconds, strMinutes, strLength As String
 
         Select Case mediaType
             Case "Audio"
@@ -162,8 +162,8 @@ Public Class frmXMLWriter
                     media_Duration = Int(MMedia.MediaDuration)
                     strSeconds = media_Duration - Int(media_Duration / 60) * 60
                     strMinutes = Int(media_Duration / 60)
-                    intSeconds = strMinutes.ToString & ":" & strSeconds.ToString
-                    w.WriteLine("        <Length>" & intSeconds & "</Length>")
+                    strLength = strMinutes.ToString & ":" & strSeconds.ToString
+                    w.WriteLine("        <Length>" & strLength & "</Length>")
                     ' The media is unloaded before the next pass loads another file into the same
                     ' MMedia object.
                     MMedia.UnLoadMedia(strFilePath)
